@@ -9,17 +9,11 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class admin_remotesessions_credentials_aspx
         Inherits Global.admin_remotesessions_credentials
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared initialized As Boolean
         Private Shared stringResource As Object
         Private Shared fileDependencies As Object
-
-        Protected WithEvents Head1 As Global.System.Web.UI.HtmlControls.HtmlHead
-        Protected WithEvents litHead As Global.System.Web.UI.WebControls.Literal
-        Protected WithEvents Image2 As Global.System.Web.UI.WebControls.Image
-        Protected WithEvents GridActions As Global.System.Web.UI.HtmlControls.HtmlGenericControl
-        Protected WithEvents ReturnButton As Global.System.Web.UI.WebControls.LinkButton
-        Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/admin/remotesessions/credentials.aspx"
@@ -85,7 +79,7 @@ Namespace ASP
         Private Sub RenderSkinCodeBlock(ByVal writer As HtmlTextWriter, ByVal parameterContainer As Control)
             Me.WriteUTF8ResourceString(writer, 0, 349, True)
             writer.Write(Telerik.Web.SkinRegistrar.GetWebResourceUrl(Me.Page, GetType(RadGrid), "Telerik.Web.UI.Skins.Metro.Common.radActionsSprite.png"))
-            Me.WriteUTF8ResourceString(writer, 349, 440, True)
+            Me.WriteUTF8ResourceString(writer, 349, 91, True)
         End Sub
 
         Private Function BuildScriptLiteral() As LiteralControl
