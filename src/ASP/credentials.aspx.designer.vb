@@ -263,6 +263,7 @@ Namespace ASP
             item.Text = "Delete"
             item.ImageUrl = "~/images/black-delete-16.png"
             CType(item, IAttributeAccessor).SetAttribute("Style", "cursor: pointer;")
+            AddHandler item.DataBinding, AddressOf BindMenuItemValue
             Return item
         End Function
 
@@ -273,8 +274,15 @@ Namespace ASP
             item.Text = "View Permissions"
             item.ImageUrl = "~/images/black-user-accounts-16.png"
             CType(item, IAttributeAccessor).SetAttribute("Style", "cursor: pointer;")
+            AddHandler item.DataBinding, AddressOf BindMenuItemValue
             Return item
         End Function
+
+        Public Sub BindMenuItemValue(ByVal sender As Object, ByVal e As EventArgs)
+            Dim item As RadMenuItem = CType(sender, RadMenuItem)
+            Dim container As GridItem = CType(item.BindingContainer, GridItem)
+            item.Value = Convert.ToString(String.Format("{0}¿{1}¿{2}", Me.Eval("CredentialID"), Me.Eval("PasswordID"), Me.Eval("Description")), CultureInfo.CurrentCulture)
+        End Sub
 
         Private Sub BuildRootMenuItems(ByVal items As RadMenuItemCollection)
             items.Add(BuildDeleteMenuItem())
