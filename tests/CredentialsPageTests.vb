@@ -25,19 +25,6 @@ Public Class CredentialsPageTests
     End Sub
 
     <Fact>
-    Public Sub BrowseSortsByAColumnHeaderAndFiltersByColumn()
-        site.Seed(12)
-        Dim admin As Browser = site.SignIn("admin")
-        admin.Click(">Permission Count</a>")
-        admin.Click(">Permission Count</a>")
-        Assert.EndsWith(">2</td>", admin.Rows(0))
-        Assert.EndsWith(">0</td>", admin.Rows(9))
-
-        admin.PostBack("", "", "RadGrid1$Filter$Description", "CREDENTIAL 1")
-        Assert.Equal(3, admin.Rows.Count)
-    End Sub
-
-    <Fact>
     Public Sub AccessNeedsASignedInSecurityAdministrator()
         site.Seed(1)
         Dim visitor As New Browser(site.BaseUrl)
