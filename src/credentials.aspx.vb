@@ -17,15 +17,15 @@ Partial Class admin_remotesessions_credentials
             ' This key must match the one used in SaveGridSettings, or saved layouts won't load.
             GridSetting.LoadGridSettings("RemoteSessionCredentialsAdmin", Session("ScreenResolution"), RadGrid1)
 
-            If Not SecurityAdmin.QueryIfSecurityAdminRole("PS Remote Sessions") Then
-                ' Passing True ends the response, so nothing after this runs for
-                ' non-administrators.
-                Response.Redirect("/error/nonsecurityadmin.aspx", True)
-            End If
-
             If HttpContext.Current.Session("PassiveNode") = True Then
                 GridActionsComboBox.Enabled = False
             End If
+        End If
+
+        If Not SecurityAdmin.QueryIfSecurityAdminRole("PS Remote Sessions") Then
+            ' Passing True ends the response, so nothing after this runs for
+            ' non-administrators, postbacks included.
+            Response.Redirect("/error/nonsecurityadmin.aspx", True)
         End If
 
     End Sub

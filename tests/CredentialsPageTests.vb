@@ -32,6 +32,12 @@ Public Class CredentialsPageTests
         Assert.Equal("/logon.aspx?ReturnUrl=%2fadmin%2fremotesessions%2fcredentials.aspx", visitor.Location)
 
         Assert.Equal("/error/nonsecurityadmin.aspx", site.SignIn("someone").Location)
+
+        Dim formerAdmin As Browser = site.SignIn("admin")
+        site.Query("DELETE FROM SecurityAdminRoles")
+        formerAdmin.Click("data-text=""Delete"" data-value=""1¿")
+        Assert.Equal("/error/nonsecurityadmin.aspx", formerAdmin.Location)
+        Assert.Equal(1L, site.Query("SELECT COUNT(*) FROM RemoteSessionCredentials"))
     End Sub
 
     <Fact>
