@@ -13,14 +13,14 @@ Namespace ASP
 
         Private Shared initialized As Boolean
         Private Shared stringResource As Object
-        Private Shared fileDependencies As Object
+        Private Shared wrappedFileDependencies As Object
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/admin/remotesessions/credentials.aspx"
             If Not initialized Then
                 stringResource = Me.ReadStringResource()
                 Dim dependencies As String() = New String() {"~/admin/remotesessions/credentials.aspx", "~/admin/remotesessions/credentials.aspx.vb"}
-                fileDependencies = GetWrappedFileDependencies(dependencies)
+                wrappedFileDependencies = GetWrappedFileDependencies(dependencies)
                 initialized = True
             End If
             Server.ScriptTimeout = 30000000
@@ -932,7 +932,7 @@ Namespace ASP
             MyBase.FrameworkInitialize()
             Me.SetStringResourcePointer(stringResource, 0)
             BuildControlTree(Me)
-            AddWrappedFileDependencies(fileDependencies)
+            AddWrappedFileDependencies(wrappedFileDependencies)
             Request.ValidateInput()
         End Sub
 
