@@ -227,7 +227,6 @@ Namespace ASP
 
         Public Sub BindCredentialIdLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As GridItem = CType(literal.BindingContainer, GridItem)
             literal.SetDataBoundString(0, Convert.ToString(Me.Eval("CredentialID"), CultureInfo.CurrentCulture))
         End Sub
 
@@ -280,7 +279,6 @@ Namespace ASP
 
         Public Sub BindMenuItemValue(ByVal sender As Object, ByVal e As EventArgs)
             Dim item As RadMenuItem = CType(sender, RadMenuItem)
-            Dim container As GridItem = CType(item.BindingContainer, GridItem)
             item.Value = Convert.ToString(String.Format("{0}¿{1}¿{2}", Me.Eval("CredentialID"), Me.Eval("PasswordID"), Me.Eval("Description")), CultureInfo.CurrentCulture)
         End Sub
 
@@ -369,7 +367,6 @@ Namespace ASP
 
         Public Sub BindDescriptionLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As GridItem = CType(literal.BindingContainer, GridItem)
             literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("Description")), CultureInfo.CurrentCulture))
         End Sub
 
@@ -388,7 +385,6 @@ Namespace ASP
 
         Public Sub BindLinkButton1(ByVal sender As Object, ByVal e As EventArgs)
             Dim button As LinkButton = CType(sender, LinkButton)
-            Dim container As GridItem = CType(button.BindingContainer, GridItem)
             button.CommandArgument = Convert.ToString(String.Format("{0}¿{1}", Me.Eval("CredentialID"), Me.Eval("PasswordID")), CultureInfo.CurrentCulture)
         End Sub
 
@@ -447,7 +443,6 @@ Namespace ASP
 
         Public Sub BindHostNameLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As GridItem = CType(literal.BindingContainer, GridItem)
             literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("HostName")), CultureInfo.CurrentCulture))
         End Sub
 
@@ -481,7 +476,6 @@ Namespace ASP
 
         Public Sub BindSiteLocationLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As GridItem = CType(literal.BindingContainer, GridItem)
             literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("SiteLocation")), CultureInfo.CurrentCulture))
         End Sub
 
@@ -513,7 +507,6 @@ Namespace ASP
 
         Public Sub BindConnectionTypeLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As GridItem = CType(literal.BindingContainer, GridItem)
             literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("RemoteConnectionType")), CultureInfo.CurrentCulture))
         End Sub
 
@@ -555,7 +548,6 @@ Namespace ASP
 
         Public Sub BindPasswordListImage(ByVal sender As Object, ByVal e As EventArgs)
             Dim img As Image = CType(sender, Image)
-            Dim container As GridItem = CType(img.BindingContainer, GridItem)
             img.ToolTip = Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("TreePath")), CultureInfo.CurrentCulture)
         End Sub
 
@@ -573,7 +565,6 @@ Namespace ASP
 
         Public Sub BindLinkedPasswordLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As GridItem = CType(literal.BindingContainer, GridItem)
             literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("Title")), CultureInfo.CurrentCulture))
         End Sub
 
@@ -625,7 +616,6 @@ Namespace ASP
 
         Public Sub BindPermissionCountLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            Dim container As GridItem = CType(literal.BindingContainer, GridItem)
             literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("PermissionCount")), CultureInfo.CurrentCulture))
         End Sub
 
