@@ -69,11 +69,11 @@ Partial Class admin_remotesessions_credentials
         GridActionsComboBox.SelectedValue = "Grid Layout Actions..."
 
         Dim CloseScript = "displayPopupMessage('Grid Settings Successfully Saved.');"
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "runJavaScript", CloseScript.ToString, True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "runJavaScript", CloseScript, True)
     End Sub
 
     Protected Sub RadMenu1_ItemClick(ByVal sender As Object, ByVal e As Telerik.Web.UI.RadMenuEventArgs)
-        Dim Items As String = e.Item.Value.ToString
+        Dim Items As String = e.Item.Value
 
         Dim collectionArray() As String
         ' Menu values use the same "¿" layout, with the description at index 2.
@@ -87,7 +87,7 @@ Partial Class admin_remotesessions_credentials
                 RadGrid1.Rebind()
 
                 Dim CloseScript = "displayPopupMessage('Remote Session Credential Successfully Deleted');"
-                ScriptManager.RegisterStartupScript(Me, Me.GetType(), "OpenWindow", CloseScript.ToString, True)
+                ScriptManager.RegisterStartupScript(Me, Me.GetType(), "OpenWindow", CloseScript, True)
             Case "View Permissions"
                 Session("CredentialID") = collectionArray(0)
                 Session("CredentialDescription") = collectionArray(2)

@@ -279,7 +279,7 @@ Namespace ASP
 
         Public Sub BindMenuItemValue(ByVal sender As Object, ByVal e As EventArgs)
             Dim item As RadMenuItem = CType(sender, RadMenuItem)
-            item.Value = Convert.ToString(String.Format("{0}¿{1}¿{2}", Me.Eval("CredentialID"), Me.Eval("PasswordID"), Me.Eval("Description")), CultureInfo.CurrentCulture)
+            item.Value = String.Format("{0}¿{1}¿{2}", Me.Eval("CredentialID"), Me.Eval("PasswordID"), Me.Eval("Description"))
         End Sub
 
         Private Sub BuildRootMenuItems(ByVal items As RadMenuItemCollection)
@@ -367,7 +367,7 @@ Namespace ASP
 
         Public Sub BindDescriptionLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("Description")), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, HttpUtility.HtmlEncode(Me.Eval("Description")))
         End Sub
 
         Private Function BuildLinkButton1() As LinkButton
@@ -385,7 +385,7 @@ Namespace ASP
 
         Public Sub BindLinkButton1(ByVal sender As Object, ByVal e As EventArgs)
             Dim button As LinkButton = CType(sender, LinkButton)
-            button.CommandArgument = Convert.ToString(String.Format("{0}¿{1}", Me.Eval("CredentialID"), Me.Eval("PasswordID")), CultureInfo.CurrentCulture)
+            button.CommandArgument = String.Format("{0}¿{1}", Me.Eval("CredentialID"), Me.Eval("PasswordID"))
         End Sub
 
         Private Function BuildDescriptionTrailLiteral() As LiteralControl
@@ -443,7 +443,7 @@ Namespace ASP
 
         Public Sub BindHostNameLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("HostName")), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, HttpUtility.HtmlEncode(Me.Eval("HostName")))
         End Sub
 
         Private Sub BuildHostNameTemplate(ByVal container As Control)
@@ -476,7 +476,7 @@ Namespace ASP
 
         Public Sub BindSiteLocationLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("SiteLocation")), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, HttpUtility.HtmlEncode(Me.Eval("SiteLocation")))
         End Sub
 
         Private Sub BuildSiteLocationTemplate(ByVal container As Control)
@@ -507,7 +507,7 @@ Namespace ASP
 
         Public Sub BindConnectionTypeLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("RemoteConnectionType")), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, HttpUtility.HtmlEncode(Me.Eval("RemoteConnectionType")))
         End Sub
 
         Private Sub BuildConnectionTypeTemplate(ByVal container As Control)
@@ -548,7 +548,7 @@ Namespace ASP
 
         Public Sub BindPasswordListImage(ByVal sender As Object, ByVal e As EventArgs)
             Dim img As Image = CType(sender, Image)
-            img.ToolTip = Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("TreePath")), CultureInfo.CurrentCulture)
+            img.ToolTip = HttpUtility.HtmlEncode(Me.Eval("TreePath"))
         End Sub
 
         Private Function BuildLinkedMiddleLiteral() As LiteralControl
@@ -565,7 +565,7 @@ Namespace ASP
 
         Public Sub BindLinkedPasswordLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("Title")), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, HttpUtility.HtmlEncode(Me.Eval("Title")))
         End Sub
 
         Private Function BuildLinkedPassword() As Label
@@ -616,7 +616,7 @@ Namespace ASP
 
         Public Sub BindPermissionCountLiteral(ByVal sender As Object, ByVal e As EventArgs)
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            literal.SetDataBoundString(0, Convert.ToString(HttpUtility.HtmlEncode(Me.Eval("PermissionCount")), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, HttpUtility.HtmlEncode(Me.Eval("PermissionCount")))
         End Sub
 
         Private Sub BuildPermissionCountTemplate(ByVal container As Control)
