@@ -1,4 +1,4 @@
-' One test a job of the credentials page, each through the running site as a browser drives it.
+' One test for each task of the credentials page, each through the running site as a browser drives it.
 Public Class CredentialsPageTests
     Implements IClassFixture(Of Site)
 
